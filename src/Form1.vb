@@ -65,9 +65,9 @@ Public Class Form1
         Dim i As Integer = 2
         For Each arquivo In arquivos
             Dim nome As String = Path.GetFileName(arquivo)
-            ' For C:\Docs and C:\Docs\A\B\x.pdf this gives "A\B". Files directly in the chosen
-            ' folder get an empty string.
-            Dim pastaRelativa As String = Path.GetDirectoryName(arquivo).Replace(pastaSelecionada, "").TrimStart("\"c)
+            ' For C:\Docs and C:\Docs\A\B\x.pdf this gives "A\B" (A/B where the separator is "/").
+            ' Files directly in the chosen folder get an empty string.
+            Dim pastaRelativa As String = Path.GetDirectoryName(arquivo).Replace(pastaSelecionada, "").TrimStart(Path.DirectorySeparatorChar)
 
             ws.Cells(i, 1).Value = nome
             ws.Cells(i, 2).Value = arquivo
