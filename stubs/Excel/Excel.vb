@@ -96,24 +96,24 @@ Public Class Range
         Me.coluna = coluna
     End Sub
 
-    Private ReadOnly Property Celula As ICell
-        Get
-            Return folha.GetRow(linha)?.GetCell(coluna)
-        End Get
-    End Property
+    ' The cell, or Nothing where it was never written.
+    Private Function Existente() As ICell
+        Return folha.GetRow(linha)?.GetCell(coluna)
+    End Function
 
     ' Nothing for an empty cell, else its text, number, date or boolean. A string is written as
     ' text and any other value as a number.
     Public Property Value As Object
         Get
-            If Celula Is Nothing Then Return Nothing
-            Select Case If(Celula.CellType = CellType.Formula, Celula.CachedFormulaResultType, Celula.CellType)
+            Dim celula As ICell = Existente()
+            If celula Is Nothing Then Return Nothing
+            Select Case If(celula.CellType = CellType.Formula, celula.CachedFormulaResultType, celula.CellType)
                 Case CellType.String
-                    Return Celula.StringCellValue
+                    Return celula.StringCellValue
                 Case CellType.Numeric
-                    Return If(DateUtil.IsCellDateFormatted(Celula), CObj(Celula.DateCellValue), Celula.NumericCellValue)
+                    Return If(DateUtil.IsCellDateFormatted(celula), CObj(celula.DateCellValue), celula.NumericCellValue)
                 Case CellType.Boolean
-                    Return Celula.BooleanCellValue
+                    Return celula.BooleanCellValue
                 Case Else
                     Return Nothing
             End Select
@@ -133,7 +133,7 @@ Public Class Range
     ' The text that the cell shows, with its number format applied; "" for an empty cell.
     Public ReadOnly Property Text As Object
         Get
-            Return New DataFormatter().FormatCellValue(Celula, folha.Workbook.GetCreationHelper().CreateFormulaEvaluator())
+            Return New DataFormatter().FormatCellValue(Existente(), folha.Workbook.GetCreationHelper().CreateFormulaEvaluator())
         End Get
     End Property
 
