@@ -32,8 +32,9 @@ Public Class Form1
         ws.Columns.AutoFit()
 
         ' The list is saved inside the listed folder, so a later export of that folder includes
-        ' this file.
+        ' this file. The earlier list is deleted first, so Excel has no file to ask about replacing.
         Dim nomeArquivoExcel As String = Path.Combine(pastaSelecionada, "LISTA NOMES.xlsx")
+        File.Delete(nomeArquivoExcel)
         wb.SaveAs(nomeArquivoExcel)
 
         ' Excel is left open for the user, so it is not quit and its objects are not released
@@ -79,6 +80,7 @@ Public Class Form1
         ws.Columns.AutoFit()
 
         Dim nomeArquivoExcel As String = Path.Combine(pastaSelecionada, "Nomes Subpastas.xlsx")
+        File.Delete(nomeArquivoExcel)
         wb.SaveAs(nomeArquivoExcel)
 
         appExcel.Visible = True
@@ -116,8 +118,9 @@ Public Class Form1
             Try
                 If File.Exists(caminhoAntigo) Then
                     ' File.Move throws if the target exists, so a name clash is reported here and
-                    ' the file keeps its old name.
-                    If Not File.Exists(caminhoNovo) Then
+                    ' the file keeps its old name. A name that changes only in letter case finds the
+                    ' file itself where case is ignored, so it is no clash.
+                    If Not File.Exists(caminhoNovo) OrElse (nomeNovo <> nomeAntigo AndAlso String.Equals(nomeNovo, nomeAntigo, StringComparison.OrdinalIgnoreCase)) Then
                         File.Move(caminhoAntigo, caminhoNovo)
                     Else
                         MessageBox.Show("Já existe um arquivo com o nome: " & nomeNovo)
@@ -195,6 +198,7 @@ Public Class Form1
         ws.Columns.AutoFit()
 
         Dim nomeArquivoExcel As String = Path.Combine(pasta, "Renomear.xlsx")
+        File.Delete(nomeArquivoExcel)
         wb.SaveAs(nomeArquivoExcel)
 
         appExcel.Visible = True
@@ -233,6 +237,8 @@ Public Class Form1
         Dim i As Integer = 2
         Dim renomeados As Integer = 0
 
+        ' The form takes no clicks while the loop runs, so DoEvents below starts no other job.
+        Me.Enabled = False
         While ws.Cells(i, 1).Value IsNot Nothing
             Dim nomeAntigo As String = ws.Cells(i, 1).Text.ToString().Trim()
             Dim nomeNovo As String = ws.Cells(i, 2).Text.ToString().Trim()
@@ -252,7 +258,7 @@ Public Class Form1
 
             Try
                 If File.Exists(caminhoAntigo) Then
-                    If Not File.Exists(caminhoNovo) Then
+                    If Not File.Exists(caminhoNovo) OrElse (nomeNovo <> nomeAntigo AndAlso String.Equals(nomeNovo, nomeAntigo, StringComparison.OrdinalIgnoreCase)) Then
                         File.Move(caminhoAntigo, caminhoNovo)
                         renomeados += 1
                     Else
@@ -271,6 +277,7 @@ Public Class Form1
             ' between rows.
             Application.DoEvents()
         End While
+        Me.Enabled = True
 
         ToolStripStatusLabel1.Text = $"Renomeação finalizada. Total: {renomeados} arquivo(s)."
 

@@ -60,6 +60,18 @@ Public Class Form1Tests
         Assert.Empty(Directory.GetFileSystemEntries(pasta))
     End Sub
 
+    ' The workbook of an earlier run is in the folder, and the list of job 1 then names it too.
+    <Theory>
+    <InlineData("btnExportarExcel", "Arquivo Excel salvo e aberto: ", "LISTA NOMES.xlsx")>
+    <InlineData("btnExportarSubarquivos", "Arquivo Excel salvo e aberto: ", "Nomes Subpastas.xlsx")>
+    <InlineData("btnGerarPlanilhaRenome", "Planilha criada: ", "Renomear.xlsx")>
+    Sub ASecondRunReplacesTheWorkbookWithoutAsking(botao As String, mensagem As String, nome As String)
+        Dim pasta As String = Usuario.Pasta("a.txt")
+        Clicar(form, botao, pasta)
+        Assert.Equal({mensagem & Path.Combine(pasta, nome)}, Clicar(form, botao, pasta))
+        Assert.Equal(3, Linhas(Ler(Path.Combine(pasta, nome))).Count)
+    End Sub
+
     <Fact>
     Sub RenameFromAWorkbook()
         Dim pasta As String = Usuario.Pasta("a.txt")

@@ -1,6 +1,7 @@
 ' Stand-in for Excel's interop assembly, Microsoft.Office.Interop.Excel. There is no Excel and no
 ' COM here, so these classes hold only the members that Form1 calls and read and write real
-' workbooks through NPOI. Excel's own window is not rebuilt.
+' workbooks through NPOI. Excel's own window is not rebuilt; its question before SaveAs replaces a
+' file is a message box.
 Imports NPOI.SS.UserModel
 Imports NPOI.SS.Util
 Imports NPOI.XSSF.UserModel
@@ -49,17 +50,25 @@ Public Class Workbook
         End Get
     End Property
 
-    ' Writes the workbook in its own format: .xlsx for one made by Workbooks.Add.
+    ' Writes the workbook in its own format: .xlsx for one made by Workbooks.Add. As Excel does,
+    ' it asks before it replaces a file, and fails unless the answer is Yes.
     Public Sub SaveAs(Filename As String)
-        Using arquivo As FileStream = File.Create(Filename)
-            livro.Write(arquivo, False)
-        End Using
+        If File.Exists(Filename) AndAlso MessageBox.Show($"A file named '{Filename}' already exists. Replace it?", "Excel", MessageBoxButtons.YesNo) <> DialogResult.Yes Then
+            Throw New IOException($"SaveAs failed: {Filename}")
+        End If
         caminho = Filename
+        Gravar()
     End Sub
 
     Public Sub Close(SaveChanges As Boolean)
-        If SaveChanges Then SaveAs(caminho)
+        If SaveChanges Then Gravar()
         livro.Close()
+    End Sub
+
+    Private Sub Gravar()
+        Using arquivo As FileStream = File.Create(caminho)
+            livro.Write(arquivo, False)
+        End Using
     End Sub
 End Class
 
