@@ -60,7 +60,7 @@ Public Class Form1Tests
         Assert.Empty(Directory.GetFileSystemEntries(pasta))
     End Sub
 
-    ' The workbook of an earlier run is in the folder, and the list of job 1 then names it too.
+    ' The workbook of an earlier run is in the folder, so the second workbook lists it beside a.txt.
     <Theory>
     <InlineData("btnExportarExcel", "Arquivo Excel salvo e aberto: ", "LISTA NOMES.xlsx")>
     <InlineData("btnExportarSubarquivos", "Arquivo Excel salvo e aberto: ", "Nomes Subpastas.xlsx")>
