@@ -1,6 +1,6 @@
 Imports NPOI.SS.UserModel
 
-' The jobs of shared/JOBS.md, driven through Form1's buttons as a user clicks them.
+' Form1's five jobs, driven through its buttons as a user clicks them.
 Public Class Form1Tests
     Implements IDisposable
 
@@ -99,7 +99,8 @@ Public Class Form1Tests
         Assert.Equal("Renomeação finalizada. Total: 2 arquivo(s).", CType(form.Controls("StatusStrip1"), StatusStrip).Items("ToolStripStatusLabel1").Text)
     End Sub
 
-    ' A row with no new name ends the run of job 3 but is skipped by job 5.
+    ' A row with no new name ends a rename from a workbook, but applying the filled-in template
+    ' skips it.
     <Theory>
     <InlineData("btnRenomearComPlanilha", "Arquivos renomeados com base na planilha!", "c.txt")>
     <InlineData("btnAplicarRenomeacao", "Renomeação concluída com sucesso!", "d.txt")>
